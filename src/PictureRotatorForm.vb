@@ -68,6 +68,10 @@ Partial Public Class PictureRotatorForm
                 'If FlipVertically is checked, turn the visibility off so the user won't be able to see the flip
                 PictureBox.Visible = False
                 'Flip the image
+                ' Under Mono, libgdiplus keeps a premultiplied copy of an ARGB picture once it is painted,
+                ' and a flip alone leaves that copy, which is what is shown, unflipped. Selecting the
+                ' frame again drops the copy first.
+                PictureBox.Image.SelectActiveFrame(New Imaging.FrameDimension(PictureBox.Image.FrameDimensionsList(0)), 0)
                 PictureBox.Image.RotateFlip(RotateFlipType.RotateNoneFlipY)
                 'Turn visibility back on
                 PictureBox.Visible = True
@@ -84,7 +88,10 @@ Partial Public Class PictureRotatorForm
 
         If OpenFileDialog.FileName <> "" Then
             'If the user selected something in the OpenFileDialog, create a picturebox with that picture.
-            PictureBox.Image = Image.FromFile(OpenFileDialog.FileName)
+            ' The picture is copied into an ARGB Bitmap, because under Mono a PictureBox draws nothing
+            ' for a 24-bit picture, such as most JPEGs, at its own size, and libgdiplus crashes when
+            ' it turns a painted 24-bit or 32-bit RGB picture.
+            PictureBox.Image = New Bitmap(Image.FromFile(OpenFileDialog.FileName))
 
             'Don't load pictures any bigger than 570 pixels wide.
             If PictureBox.Image.Width > decMaxWidth Then
