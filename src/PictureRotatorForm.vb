@@ -90,8 +90,10 @@ Partial Public Class PictureRotatorForm
             'If the user selected something in the OpenFileDialog, create a picturebox with that picture.
             ' The picture is copied into an ARGB Bitmap, because under Mono a PictureBox draws nothing
             ' for a 24-bit picture, such as most JPEGs, at its own size, and libgdiplus crashes when
-            ' it turns a painted 24-bit or 32-bit RGB picture.
-            PictureBox.Image = New Bitmap(Image.FromFile(OpenFileDialog.FileName))
+            ' it turns a painted 24-bit or 32-bit RGB picture. The file's own image is then released.
+            Using imgFile As Image = Image.FromFile(OpenFileDialog.FileName)
+                PictureBox.Image = New Bitmap(imgFile)
+            End Using
 
             'Don't load pictures any bigger than 570 pixels wide.
             If PictureBox.Image.Width > decMaxWidth Then
