@@ -84,9 +84,8 @@ Partial Public Class PictureRotatorForm
         Dim decRatio As Decimal                         'Fraction to multiply by to obtain the right height
 
         'Execute the OpenFileDialog control
-        OpenFileDialog.ShowDialog()
-
-        If OpenFileDialog.FileName <> "" Then
+        ' Cancel leaves FileName as it was, so only OK loads a picture.
+        If OpenFileDialog.ShowDialog() = DialogResult.OK AndAlso OpenFileDialog.FileName <> "" Then
             'If the user selected something in the OpenFileDialog, create a picturebox with that picture.
             ' The picture is copied into an ARGB Bitmap, because under Mono a PictureBox draws nothing
             ' for a 24-bit picture, such as most JPEGs, at its own size, and libgdiplus crashes when
@@ -294,26 +293,25 @@ Partial Public Class PictureRotatorForm
         If File.Exists(Application.StartupPath + "\settings.dat") Then
             'If that settings file exists
             'Create the file stream from that file
-            Dim filStrm As StreamReader
-            filStrm = File.OpenText(Application.StartupPath + "\settings.dat")
+            ' Using closes the file even when a value in it can't be read, so Closing can rewrite it.
+            Using filStrm As StreamReader = File.OpenText(Application.StartupPath + "\settings.dat")
 
-            ' The values are read back in the order they are written in Closing: six True/False
-            ' lines for the menu items, then one ARGB integer.
-            Me.ClockwiseMenuItem.Checked = CBool(filStrm.ReadLine())
-            Me.CounterclockwiseMenuItem.Checked = CBool(filStrm.ReadLine())
-            Me.FlipVerticalMenuItem.Checked = CBool(filStrm.ReadLine())
-            Me.Speed1MenuItem.Checked = CBool(filStrm.ReadLine())
-            Me.Speed2MenuItem.Checked = CBool(filStrm.ReadLine())
-            Me.Speed3MenuItem.Checked = CBool(filStrm.ReadLine())
-            ' The colour is stored as the signed value from ToArgb, which keeps alpha. For
-            ' example, White is stored as -1.
-            Me.BackColor = System.Drawing.Color.FromArgb(CInt(filStrm.ReadLine()))
-            filStrm.Close()
+                ' The values are read back in the order they are written in Closing: six True/False
+                ' lines for the menu items, then one ARGB integer.
+                Me.ClockwiseMenuItem.Checked = CBool(filStrm.ReadLine())
+                Me.CounterclockwiseMenuItem.Checked = CBool(filStrm.ReadLine())
+                Me.FlipVerticalMenuItem.Checked = CBool(filStrm.ReadLine())
+                Me.Speed1MenuItem.Checked = CBool(filStrm.ReadLine())
+                Me.Speed2MenuItem.Checked = CBool(filStrm.ReadLine())
+                Me.Speed3MenuItem.Checked = CBool(filStrm.ReadLine())
+                ' The colour is stored as the signed value from ToArgb, which keeps alpha. For
+                ' example, White is stored as -1.
+                Me.BackColor = System.Drawing.Color.FromArgb(CInt(filStrm.ReadLine()))
+            End Using
         End If
 
-        If Me.ClockwiseMenuItem.Checked = clckTrue OrElse Me.CounterclockwiseMenuItem.Checked = clckTrue Then
-            'if clockwise menu item checked, find out which speed is checked and switch to the mshrIncrement constant to that speed
-            'Otherwise mshrIncrement keeps its default value of 1 from the class declarations
+        If Me.ClockwiseMenuItem.Checked = clckTrue OrElse Me.CounterclockwiseMenuItem.Checked = clckTrue OrElse Me.FlipVerticalMenuItem.Checked = clckTrue Then
+            'Find out which speed is checked and switch mshrIncrement to that speed, also when Flip is checked, so a later spin runs at the checked speed
             Const intOne As Int16 = 1               'Constant 1
             Const intTwo As Int16 = 2               'Constant 2
             Const intThree As Int16 = 3             'Constant 3
