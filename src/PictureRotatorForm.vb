@@ -57,9 +57,9 @@ Partial Public Class PictureRotatorForm
 
     Private Sub PictureBox_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox.Click
         'If the user clicks on the picture, either rotate it or flip it depending on what's checked in the menu.
-        Const clckTrue As Boolean = True
+        Const blnTrue As Boolean = True
 
-        If mblnPictureLoaded = clckTrue Then
+        If mblnPictureLoaded = blnTrue Then
             'Make sure a picture is loaded
             If FlipVerticalMenuItem.Checked = False Then
                 'If FlipVerticalMenuItem isn't checked, start the SpinTimer to spin the picture.
@@ -80,7 +80,7 @@ Partial Public Class PictureRotatorForm
     End Sub
 
     Private Sub OpenMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OpenMenuItem.Click
-        Const decMaxWidth As Integer = 570              'Maximum width the PictureBox will be with default settings
+        Const intMaxWidth As Integer = 570              'Maximum width the PictureBox will be with default settings
         Dim decRatio As Decimal                         'Fraction to multiply by to obtain the right height
 
         'Execute the OpenFileDialog control
@@ -95,13 +95,13 @@ Partial Public Class PictureRotatorForm
             End Using
 
             'Don't load pictures any bigger than 570 pixels wide.
-            If PictureBox.Image.Width > decMaxWidth Then
+            If PictureBox.Image.Width > intMaxWidth Then
                 'If the image is more than 570 pixels wide, calculate ratio to multiply by to get the correctly-proportioned height and make the PictureBox fit 570 pixels.
-                decRatio = CDec(decMaxWidth / PictureBox.Image.Width)
+                decRatio = CDec(intMaxWidth / PictureBox.Image.Width)
                 ' StretchImage is set before the size, because AutoSize would replace the size
                 ' with the image's own.
                 PictureBox.SizeMode = PictureBoxSizeMode.StretchImage
-                PictureBox.Width = decMaxWidth
+                PictureBox.Width = intMaxWidth
                 ' For example, a picture 1140 wide and 800 high gives a ratio of 0.5 and a box of
                 ' 570 by 400.
                 PictureBox.Height = Convert.ToInt32(decRatio * PictureBox.Image.Height)
@@ -123,7 +123,7 @@ Partial Public Class PictureRotatorForm
         'This procedure allows for rotation of the picture in the PictureBox. A half-circle RotationTransform is applied and the OnPaint event is called over and
         'over again (that's a lot changed half-circles per second) to make the image look like it's rotating.  This procedure is sort of a Crazy Eight's
         'at handling different menu items checked.  
-        Const clckTrue As Boolean = True
+        Const blnTrue As Boolean = True
 
         Select Case mdecAngle
             Case 180
@@ -134,7 +134,7 @@ Partial Public Class PictureRotatorForm
                 Me.Invalidate()
 
                 'If clockwise menu item is checked, increment angle by shrIncrement, else decrement
-                If ClockwiseMenuItem.Checked = clckTrue Then
+                If ClockwiseMenuItem.Checked = blnTrue Then
                     mdecAngle += mshrIncrement
                 Else
                     mdecAngle -= mshrIncrement
@@ -156,7 +156,7 @@ Partial Public Class PictureRotatorForm
                 Me.Invalidate()
 
                 'If clockwise menu item is checked, increment angle by shrIncrement, else decrement
-                If ClockwiseMenuItem.Checked = clckTrue Then
+                If ClockwiseMenuItem.Checked = blnTrue Then
                     mdecAngle += mshrIncrement
                 Else
                     mdecAngle -= mshrIncrement
@@ -174,9 +174,9 @@ Partial Public Class PictureRotatorForm
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         'Rotate the image 180 degrees
-        Const clckTrue As Boolean = True        'Constant True
+        Const blnTrue As Boolean = True        'Constant True
 
-        If mblnPictureLoaded = clckTrue Then
+        If mblnPictureLoaded = blnTrue Then
             'Make a graphics object
             Dim grfx As Graphics = e.Graphics
 
@@ -283,7 +283,7 @@ Partial Public Class PictureRotatorForm
 
     Private Sub PictureRotatorForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'We need to reset these styles so when spinning the image is flicker free.
-        Const clckTrue As Boolean = True        'Constant True
+        Const blnTrue As Boolean = True        'Constant True
 
         Me.SetStyle(ControlStyles.DoubleBuffer, True)
         Me.SetStyle(ControlStyles.UserPaint, True)
@@ -310,7 +310,7 @@ Partial Public Class PictureRotatorForm
             End Using
         End If
 
-        If Me.ClockwiseMenuItem.Checked = clckTrue OrElse Me.CounterclockwiseMenuItem.Checked = clckTrue OrElse Me.FlipVerticalMenuItem.Checked = clckTrue Then
+        If Me.ClockwiseMenuItem.Checked = blnTrue OrElse Me.CounterclockwiseMenuItem.Checked = blnTrue OrElse Me.FlipVerticalMenuItem.Checked = blnTrue Then
             'Find out which speed is checked and switch mshrIncrement to that speed, also when Flip is checked, so a later spin runs at the checked speed
             Const intOne As Int16 = 1               'Constant 1
             Const intTwo As Int16 = 2               'Constant 2
@@ -328,9 +328,9 @@ Partial Public Class PictureRotatorForm
         End If
 
         ' When Flip was restored, neither branch runs and the stop angle stays 0.
-        If Me.ClockwiseMenuItem.Checked = clckTrue Then
+        If Me.ClockwiseMenuItem.Checked = blnTrue Then
             mshrStopAngle = 360
-        ElseIf Me.CounterclockwiseMenuItem.Checked = clckTrue Then
+        ElseIf Me.CounterclockwiseMenuItem.Checked = blnTrue Then
             mshrStopAngle = 0
         End If
     End Sub
