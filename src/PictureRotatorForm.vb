@@ -181,10 +181,10 @@ Partial Public Class PictureRotatorForm
             Dim grfx As Graphics = e.Graphics
 
             'Set rotation
-            grfx.RotateTransform(Convert.ToSingle(mdecAngle))
+            grfx.RotateTransform(mdecAngle)
 
             'Translate system to be able to see the image
-            grfx.TranslateTransform(CType(PictureBox.Location.X + (PictureBox.Width \ 2), Single), PictureBox.Location.Y + (PictureBox.Height \ 2), MatrixOrder.Append)
+            grfx.TranslateTransform(PictureBox.Location.X + (PictureBox.Width \ 2), PictureBox.Location.Y + (PictureBox.Height \ 2), MatrixOrder.Append)
 
             'Draw the image with the rotation
             grfx.DrawImage(PictureBox.Image, PictureBox.Width \ 2, PictureBox.Height \ 2, 0 - PictureBox.Width, 0 - PictureBox.Height)
