@@ -33,7 +33,7 @@ Partial Public Class PictureRotatorForm
         Me.ClockwiseMenuItem = New System.Windows.Forms.MenuItem()
         Me.CounterclockwiseMenuItem = New System.Windows.Forms.MenuItem()
         Me.FlipVerticalMenuItem = New System.Windows.Forms.MenuItem()
-        Me.MenuItem10 = New System.Windows.Forms.MenuItem()
+        Me.OptionsSeparatorMenuItem = New System.Windows.Forms.MenuItem()
         Me.SpinSpeedMenuItem = New System.Windows.Forms.MenuItem()
         Me.Speed1MenuItem = New System.Windows.Forms.MenuItem()
         Me.Speed2MenuItem = New System.Windows.Forms.MenuItem()
@@ -81,7 +81,7 @@ Partial Public Class PictureRotatorForm
         'OptionsMenuItem
         '
         Me.OptionsMenuItem.Index = 1
-        Me.OptionsMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.ClockwiseMenuItem, Me.CounterclockwiseMenuItem, Me.FlipVerticalMenuItem, Me.MenuItem10, Me.SpinSpeedMenuItem})
+        Me.OptionsMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.ClockwiseMenuItem, Me.CounterclockwiseMenuItem, Me.FlipVerticalMenuItem, Me.OptionsSeparatorMenuItem, Me.SpinSpeedMenuItem})
         Me.OptionsMenuItem.Text = "&Options"
         '
         'ClockwiseMenuItem
@@ -103,10 +103,10 @@ Partial Public Class PictureRotatorForm
         Me.FlipVerticalMenuItem.RadioCheck = True
         Me.FlipVerticalMenuItem.Text = "&Flip Vertically"
         '
-        'MenuItem10
+        'OptionsSeparatorMenuItem
         '
-        Me.MenuItem10.Index = 3
-        Me.MenuItem10.Text = "-"
+        Me.OptionsSeparatorMenuItem.Index = 3
+        Me.OptionsSeparatorMenuItem.Text = "-"
         '
         'SpinSpeedMenuItem
         '
@@ -206,7 +206,7 @@ Partial Public Class PictureRotatorForm
     Friend WithEvents Speed2MenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents Speed3MenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents CounterclockwiseMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents OptionsSeparatorMenuItem As System.Windows.Forms.MenuItem
 #End Region
 
 End Class
