@@ -164,7 +164,7 @@ Partial Public Class PictureRotatorForm
         End Select
     End Sub
 
-#Region "OnPaint life"
+#Region "OnPaint"
 
     ''' <summary>
     ''' The rotation is applied first, and the Append translation moves the origin to the PictureBox
